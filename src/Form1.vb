@@ -59,6 +59,13 @@ Public Class Form1
 
     End Sub
 
+    ' The path of a node for IO: a drive's text ends in a separator, and FullPath adds
+    ' TreeView1.PathSeparator after it, so the doubled separator is collapsed ("/\tmp" would be
+    ' taken for a UNC path under Mono).
+    Private Function caminho(ByVal node As TreeNode) As String
+        Return node.FullPath.Replace(IO.Path.DirectorySeparatorChar & TreeView1.PathSeparator, IO.Path.DirectorySeparatorChar)
+    End Function
+
     ''' <summary>
     ''' Fills a drive or folder node with its subfolders, then libraries, then slide files, each
     ''' sorted into its own icon.
@@ -69,26 +76,26 @@ Public Class Form1
         ' Folders that cannot be listed show the error and keep whatever children were added
         ' before it.
         On Error GoTo tratar
-        dirs = IO.Directory.GetDirectories(node.FullPath)
+        dirs = IO.Directory.GetDirectories(caminho(node))
         For Each f In dirs
-            x = f.LastIndexOf("\")
+            x = f.LastIndexOf(IO.Path.DirectorySeparatorChar)
             nos = node.Nodes.Add(f.Substring(x + 1, f.Length - x - 1))
             nos.ImageIndex = 1
             nos.Tag = "dir"
             nos.Nodes.Add("")
         Next
-        slbs = IO.Directory.GetFiles(node.FullPath, "*.slb")
+        slbs = IO.Directory.GetFiles(caminho(node), "*.slb")
         For Each f In slbs
-            x = f.LastIndexOf("\")
+            x = f.LastIndexOf(IO.Path.DirectorySeparatorChar)
             nos = node.Nodes.Add(f.Substring(x + 1, f.Length - x - 1))
             nos.ImageIndex = 3
             nos.Tag = "slb"
             nos.Nodes.Add("")
         Next
         ' Slide files get no placeholder child, so they cannot be expanded.
-        slds = IO.Directory.GetFiles(node.FullPath, "*.sld")
+        slds = IO.Directory.GetFiles(caminho(node), "*.sld")
         For Each f In slds
-            x = f.LastIndexOf("\")
+            x = f.LastIndexOf(IO.Path.DirectorySeparatorChar)
             nos = node.Nodes.Add(f.Substring(x + 1, f.Length - x - 1))
             nos.Tag = "sld"
             nos.ImageIndex = 4
@@ -129,7 +136,7 @@ tratar:
     ''' </summary>
     Private Sub lerslb(ByVal node As Windows.Forms.TreeNode)
         Dim arquivo As String
-        arquivo = node.FullPath
+        arquivo = caminho(node)
         If lerarquivo(arquivo) Then
             Dim c As TreeNode
             Dim nomeslide As Object
@@ -526,7 +533,7 @@ tratar:
         arquivo.Text = e.Node.FullPath()
         s = e.Node.Tag
         If s = "sld" Then
-            If lerarquivo(e.Node.FullPath) Then
+            If lerarquivo(caminho(e.Node)) Then
                 desenha()
             End If
         ElseIf s Like "slb(*)" Then
@@ -583,7 +590,7 @@ tratar:
         Dim dirslds() As Object, i As Long
         node = TreeView1.SelectedNode
         If node.Tag = "dir" Then
-            dirslds = IO.Directory.GetFiles(node.FullPath, "*.sld")
+            dirslds = IO.Directory.GetFiles(caminho(node), "*.sld")
             If (dirslds.GetLength(0) > 0) Then
                 SaveFileDialog1.DefaultExt = "slb"
                 If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -595,7 +602,7 @@ tratar:
                     ' empty closing entry, e.g. 3 slides give 32 + 36*4 = 176.
                     inicio = 32 + 36 * (1 + dirslds.Length)
                     For Each origem In dirslds
-                        x = origem.LastIndexOf("\")
+                        x = origem.LastIndexOf(IO.Path.DirectorySeparatorChar)
                         ' Drops the folder and the 4-character ".sld" extension, leaving the name
                         ' stored in the entry.
                         p = origem.Substring(x + 1, origem.Length - 5 - x)

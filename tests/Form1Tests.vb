@@ -1,14 +1,177 @@
+''' <summary>
+''' Each job of Form1, run as its user runs it, on slides written into a temporary folder.
+''' </summary>
 Public Class Form1Tests
+    Implements IDisposable
+
+    Private ReadOnly pasta As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+    Private ReadOnly f As Form1 = abrir()
+    ' A red line across a 40 x 30 slide, 10 above its foot; slides of 40 x 30 and 60 x 30 with a
+    ' green and a blue line.
+    Private ReadOnly vermelha As Byte() = slide(40, 30, {1, 255}, palavras(0, 10, 39, 10))
+    Private ReadOnly verde As Byte() = slide(40, 30, {3, 255}, palavras(0, 5, 39, 5))
+    Private ReadOnly azul As Byte() = slide(60, 30, {5, 255}, palavras(0, 20, 59, 20))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        f.Dispose()
+        IO.Directory.Delete(pasta, True)
+    End Sub
+
+    Private Function cor(ByVal x As Integer, ByVal y As Integer) As Color
+        Return CType(f.PictureBox1.Image, Bitmap).GetPixel(x, y)
+    End Function
+
+    ' Writes a.sld, lib.slb (um, dois) and a subfolder, and expands the folder in the tree.
+    Private Function preparar() As TreeNode
+        IO.Directory.CreateDirectory(IO.Path.Combine(pasta, "sub"))
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "a.sld"), vermelha)
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "lib.slb"), biblioteca({"um", "dois"}, verde, azul))
+        Return no(f, pasta)
+    End Function
 
     <Fact>
     Public Sub Inicia()
-        Using f As Form1 = abrir()
-            Assert.Equal("SlideViewer2", f.Text)
-            Assert.Equal(IO.Directory.GetLogicalDrives().Length, f.TreeView1.Nodes.Count)
-            Assert.Same(f.TreeView1.Nodes(0), f.TreeView1.SelectedNode)
-            Assert.Equal(f.TreeView1.Nodes(0).Text, f.arquivo.Text)
-            Assert.Equal(7, f.ImageList1.Images.Count)
-        End Using
+        Assert.Equal("SlideViewer2", f.Text)
+        Assert.Equal(IO.Directory.GetLogicalDrives().Length, f.TreeView1.Nodes.Count)
+        Assert.Same(f.TreeView1.Nodes(0), f.TreeView1.SelectedNode)
+        Assert.Equal(f.TreeView1.Nodes(0).Text, f.arquivo.Text)
+        Assert.Equal(7, f.ImageList1.Images.Count)
+    End Sub
+
+    <Fact>
+    Public Sub NavegaPelasPastas()
+        Dim n As TreeNode = preparar()
+        Assert.Equal({"sub", "lib.slb", "a.sld"}, textos(n))
+        Assert.Equal({1, 3, 4}, n.Nodes.Cast(Of TreeNode).Select(Function(c) c.ImageIndex))
+    End Sub
+
+    <Fact>
+    Public Sub DesenhaArquivoDeSlide()
+        Dim n As TreeNode = filho(preparar(), "a.sld")
+        f.TreeView1.SelectedNode = n
+        Assert.Equal(New Size(40, 30), f.PictureBox1.Image.Size)
+        Assert.Equal(Color.FromArgb(255, 0, 0), cor(20, 20))
+        Assert.Equal("(40 x 30)", f.tamanho.Text)
+        Assert.Equal(n.FullPath, f.arquivo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AbreBiblioteca()
+        Dim n As TreeNode = filho(preparar(), "lib.slb")
+        n.Expand()
+        Assert.Equal({"um", "dois"}, textos(n))
+        Assert.Equal("2" & My.Resources.slides, f.tamanho.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DesenhaSlideDaBiblioteca()
+        Dim n As TreeNode = filho(preparar(), "lib.slb")
+        n.Expand()
+        f.TreeView1.SelectedNode = filho(n, "dois")
+        Assert.Equal(New Size(60, 30), f.PictureBox1.Image.Size)
+        Assert.Equal(Color.FromArgb(0, 0, 255), cor(30, 10))
+    End Sub
+
+    <Fact>
+    Public Sub AmpliaReduzERedesenha()
+        f.TreeView1.SelectedNode = filho(preparar(), "a.sld")
+        f.zmais.PerformClick()
+        Assert.Equal(New Size(80, 60), f.PictureBox1.Image.Size)
+        Assert.Equal(Color.FromArgb(255, 0, 0), cor(40, 40))
+        f.zmenos.PerformClick()
+        f.zmenos.PerformClick()
+        Assert.Equal(New Size(20, 15), f.PictureBox1.Image.Size)
+        f.PictureBox1.Image = Nothing
+        f.redesenha.PerformClick()
+        Assert.Equal(New Size(20, 15), f.PictureBox1.Image.Size)
+    End Sub
+
+    <Fact>
+    Public Sub EscolheCorDeFundo()
+        f.TreeView1.SelectedNode = filho(preparar(), "a.sld")
+        f.ColorDialog1.Color = Color.Yellow
+        responder(AddressOf f.Button1.PerformClick)
+        Assert.Equal(Color.Yellow.ToArgb(), f.Button1.BackColor.ToArgb())
+        Assert.Equal(Color.Yellow.ToArgb(), f.PictureBox1.BackColor.ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub ExtraiSlide()
+        Dim n As TreeNode = filho(preparar(), "lib.slb")
+        n.Expand()
+        f.TreeView1.SelectedNode = filho(n, "dois")
+        Dim destino As String = IO.Path.Combine(pasta, "extraido.sld")
+        Dim msgs = responder(AddressOf f.ExtrairSlideToolStripMenuItem.PerformClick, destino)
+        Assert.Equal(azul, IO.File.ReadAllBytes(destino))
+        Assert.Equal({destino & vbCrLf & My.Resources.sldsalvo}, msgs)
+    End Sub
+
+    <Fact>
+    Public Sub ExtraiTodosOsSlides()
+        Dim n As TreeNode = filho(preparar(), "lib.slb")
+        n.Expand()
+        f.TreeView1.SelectedNode = n
+        f.FolderBrowserDialog1.SelectedPath = IO.Path.Combine(pasta, "sub")
+        Dim msgs = responder(AddressOf f.ExtrairTodosOsSlidesToolStripMenuItem.PerformClick)
+        Assert.Equal(verde, IO.File.ReadAllBytes(IO.Path.Combine(pasta, "sub", "um.sld")))
+        Assert.Equal(azul, IO.File.ReadAllBytes(IO.Path.Combine(pasta, "sub", "dois.sld")))
+        Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(pasta, "sub")).Length)
+        Assert.Single(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub CriaBibliotecaDaPasta()
+        Dim n As TreeNode = preparar()
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "b.sld"), azul)
+        f.TreeView1.SelectedNode = n
+        Dim msgs = responder(AddressOf f.CriarSLBDestaPastaToolStripMenuItem.PerformClick, IO.Path.Combine(pasta, "nova.slb"))
+        Assert.Equal({My.Resources.criaslb}, msgs)
+        Dim nova As TreeNode = filho(n, "nova.slb")
+        nova.Expand()
+        Assert.Equal({"a", "b"}, textos(nova).OrderBy(Function(t) t))
+        f.TreeView1.SelectedNode = filho(nova, "b")
+        Assert.Equal(New Size(60, 30), f.PictureBox1.Image.Size)
+        Assert.Equal(Color.FromArgb(0, 0, 255), cor(30, 10))
+    End Sub
+
+    <Fact>
+    Public Sub ExportaDXF()
+        f.TreeView1.SelectedNode = filho(preparar(), "a.sld")
+        Dim destino As String = IO.Path.Combine(pasta, "a.dxf")
+        responder(AddressOf f.ExportarComoDXFToolStripMenuItem.PerformClick, destino)
+        Assert.Equal({"0", "SECTION", "2", "ENTITIES", "0", "LINE", "8", "1", "62", "1", "10", "0", "20", "10", "11", "39", "21", "10", "0", "ENDSEC", "0", "EOF"}, IO.File.ReadAllLines(destino))
+    End Sub
+
+    <Fact>
+    Public Sub Sai()
+        f.SairToolStripMenuItem.PerformClick()
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub AvisaEscolhaErradaNoMenu()
+        Dim n As TreeNode = preparar()
+        Dim avisos = Function(no As TreeNode, item As ToolStripMenuItem)
+                         f.TreeView1.SelectedNode = no
+                         Return responder(AddressOf item.PerformClick).Single()
+                     End Function
+        Assert.Equal(My.Resources.selecionesld, avisos(filho(n, "lib.slb"), f.ExtrairSlideToolStripMenuItem))
+        Assert.Equal(My.Resources.selecioneslb, avisos(n, f.ExtrairSlideToolStripMenuItem))
+        Assert.Equal(My.Resources.selecioneslb, avisos(filho(n, "a.sld"), f.ExtrairTodosOsSlidesToolStripMenuItem))
+        Assert.Equal(My.Resources.selecionepasta, avisos(filho(n, "a.sld"), f.CriarSLBDestaPastaToolStripMenuItem))
+        Assert.Equal(My.Resources.criaslbcontenha & vbCrLf & My.Resources.criaslbcontenhafim, avisos(filho(n, "sub"), f.CriarSLBDestaPastaToolStripMenuItem))
+        Assert.Equal(My.Resources.slecionesldslb, avisos(n, f.ExportarComoDXFToolStripMenuItem))
+    End Sub
+
+    <Fact>
+    Public Sub AvisaSlideAntigoEArquivoInexistente()
+        Dim antigo As Byte() = slide(40, 30)
+        antigo(18) = 1
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "antigo.sld"), antigo)
+        Dim n As TreeNode = preparar()
+        IO.File.Delete(IO.Path.Combine(pasta, "a.sld"))
+        Assert.Equal({My.Resources.slideantigo}, responder(Sub() f.TreeView1.SelectedNode = filho(n, "antigo.sld")))
+        Assert.Equal({My.Resources.arqinexist}, responder(Sub() f.TreeView1.SelectedNode = filho(n, "a.sld")))
     End Sub
 
 End Class
