@@ -180,10 +180,11 @@ tratar:
                               ByteArray(65 + p * 36) * 256 + _
                               ByteArray(64 + p * 36)
             Next
-            ' Finds each slide's end by stepping over records from its start until an end record
-            ' (252), so fins(p) is the index of that end record, or nBytesRead if none is found.
+            ' Finds each slide's end by stepping over records from its first record, 31 bytes after
+            ' its start, until an end record (252), so fins(p) is the index of that end record, or
+            ' nBytesRead if none is found.
             For p = 0 To n
-                i = inis(p) - 1
+                i = inis(p) + 31
                 While i < nBytesRead
                     n1 = ByteArray(i)
                     n2 = ByteArray(i + 1)
@@ -274,12 +275,13 @@ tratar:
                         na = 8
                         dxflinha(sw, x1, y1, x2, y2, altura, cor)
                     Case 251
-                        ' Offset records add (byte - 256) to the previous vector, e.g. a byte of
-                        ' 250 moves the point by -6.
-                        x1 = x1 + j - 256
-                        x2 = x2 + ByteArray(i + 3) - 256
-                        y1 = y1 + ByteArray(i + 2) - 256
-                        y2 = y2 + ByteArray(i + 4) - 256
+                        ' Offset records add signed bytes to the previous vector: 0 to 127 stand
+                        ' for themselves and 128 to 255 for -128 to -1, e.g. a byte of 250 moves
+                        ' the point by -6.
+                        x1 = x1 + (j Xor 128) - 128
+                        x2 = x2 + (ByteArray(i + 3) Xor 128) - 128
+                        y1 = y1 + (ByteArray(i + 2) Xor 128) - 128
+                        y2 = y2 + (ByteArray(i + 4) Xor 128) - 128
                         na = 5
                         dxflinha(sw, x1, y1, x2, y2, altura, cor)
                     Case 253
@@ -295,7 +297,7 @@ tratar:
                             s(k - 1).X = z2 * 256 + z1
                             z1 = ByteArray(i + k * 6 + 4)
                             z2 = ByteArray(i + k * 6 + 5)
-                            s(k - 1).Y = altura - (z2 * 256 + z1)
+                            s(k - 1).Y = z2 * 256 + z1
                         Next
                         ' After this loop k holds the last index, so the next call closes the
                         ' outline back to the first point.
@@ -309,8 +311,8 @@ tratar:
                     Case 254
                         Dim z1 As Object
                         z1 = ByteArray(i + 2)
-                        x2 = x1 + j - 256
-                        y2 = y1 + z1 - 256
+                        x2 = x1 + (j Xor 128) - 128
+                        y2 = y1 + (z1 Xor 128) - 128
                         dxflinha(sw, x1, y1, x2, y2, altura, cor)
                         x1 = x2
                         y1 = y2
@@ -388,10 +390,10 @@ tratar:
                             ' subtracted from the scaled height.
                             g.DrawLine(p, CInt(x1 * escala), altura - CInt(y1 * escala), CInt(x2 * escala), altura - CInt(y2 * escala))
                         Case 251
-                            x1 = x1 + j - 256
-                            x2 = x2 + ByteArray(i + 3) - 256
-                            y1 = y1 + ByteArray(i + 2) - 256
-                            y2 = y2 + ByteArray(i + 4) - 256
+                            x1 = x1 + (j Xor 128) - 128
+                            x2 = x2 + (ByteArray(i + 3) Xor 128) - 128
+                            y1 = y1 + (ByteArray(i + 2) Xor 128) - 128
+                            y2 = y2 + (ByteArray(i + 4) Xor 128) - 128
                             na = 5
                             g.DrawLine(p, CInt(x1 * escala), altura - CInt(y1 * escala), CInt(x2 * escala), altura - CInt(y2 * escala))
                         Case 253
@@ -412,8 +414,8 @@ tratar:
                         Case 254
                             Dim z1 As Object
                             z1 = ByteArray(i + 2)
-                            x2 = x1 + j - 256
-                            y2 = y1 + z1 - 256
+                            x2 = x1 + (j Xor 128) - 128
+                            y2 = y1 + (z1 Xor 128) - 128
                             g.DrawLine(p, CInt(x1 * escala), altura - CInt(y1 * escala), CInt(x2 * escala), altura - CInt(y2 * escala))
                             x1 = x2
                             y1 = y2
@@ -584,7 +586,7 @@ tratar:
     ''' </summary>
     Private Sub CriarSLBDestaPastaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CriarSLBDestaPastaToolStripMenuItem.Click
         Dim node As TreeNode, origem As String, destino As String
-        Dim cabecalho() As Byte = {0, 117, 116, 111, 67, 65, 68, 32, 83, 108, 105, 100, 101, 32, 76, 105, 98, 114, 97, 114, 121, 32, 49, 46, 48, 13, 10, 26, 0, 0, 0, 0}
+        Dim cabecalho() As Byte = {65, 117, 116, 111, 67, 65, 68, 32, 83, 108, 105, 100, 101, 32, 76, 105, 98, 114, 97, 114, 121, 32, 49, 46, 48, 13, 10, 26, 0, 0, 0, 0}
         Dim f As IO.FileInfo, f2 As IO.FileStream, bytes() As Byte, inicio As Object
         Dim x As Object, p As String, im As Object, t As Byte, n As Long
         Dim dirslds() As Object, i As Long

@@ -35,8 +35,11 @@ Friend Module Ajuda
                                Next
                            End Sub
         t.Start()
-        acao()
-        t.Dispose()
+        Try
+            acao()
+        Finally
+            t.Dispose()
+        End Try
         Return lidas
     End Function
 

@@ -126,6 +126,8 @@ Public Class Form1Tests
         f.TreeView1.SelectedNode = n
         Dim msgs = responder(AddressOf f.CriarSLBDestaPastaToolStripMenuItem.PerformClick, IO.Path.Combine(pasta, "nova.slb"))
         Assert.Equal({My.Resources.criaslb}, msgs)
+        ' The library signature begins with "A".
+        Assert.Equal(CByte(65), IO.File.ReadAllBytes(IO.Path.Combine(pasta, "nova.slb"))(0))
         Dim nova As TreeNode = filho(n, "nova.slb")
         nova.Expand()
         Assert.Equal({"a", "b"}, textos(nova).OrderBy(Function(t) t))
@@ -172,6 +174,49 @@ Public Class Form1Tests
         IO.File.Delete(IO.Path.Combine(pasta, "a.sld"))
         Assert.Equal({My.Resources.slideantigo}, responder(Sub() f.TreeView1.SelectedNode = filho(n, "antigo.sld")))
         Assert.Equal({My.Resources.arqinexist}, responder(Sub() f.TreeView1.SelectedNode = filho(n, "a.sld")))
+    End Sub
+
+    ' Exports the slide selected in the tree as DXF and returns its lines.
+    Private Function exportar() As String()
+        Dim destino As String = IO.Path.Combine(pasta, "s.dxf")
+        responder(AddressOf f.ExportarComoDXFToolStripMenuItem.PerformClick, destino)
+        Return IO.File.ReadAllLines(destino)
+    End Function
+
+    Private Function linha(ByVal cor As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As String()
+        Return {"0", "LINE", "8", cor, "62", cor, "10", x1, "20", y1, "11", x2, "21", y2}
+    End Function
+
+    <Fact>
+    Public Sub DeslocamentosTemSinal()
+        ' A red vector, then in green an offset vector (+5, +5, -5, -5) and a common endpoint (-20, 0).
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "d.sld"), slide(120, 120, {1, 255}, palavras(50, 0, 50, 100), {3, 255}, {5, 251, 5, 251, 251}, {236, 254, 0}))
+        f.TreeView1.SelectedNode = filho(no(f, pasta), "d.sld")
+        Assert.Equal(Color.FromArgb(0, 255, 0), cor(45, 115))
+        Assert.Equal(linha(1, 50, 0, 50, 100).Concat(linha(3, 55, 5, 45, 95)).Concat(linha(3, 55, 5, 35, 5)), exportar().Skip(4).Take(42))
+    End Sub
+
+    <Fact>
+    Public Sub ContornoDoPreenchimentoMantemOY()
+        ' A fill: its count (the points + 1), the points (10,10), (110,10), (60,80), then a closing record.
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "p.sld"), slide(120, 90, {0, 253, 4, 0, 0, 0}, {0, 253, 10, 0, 10, 0}, {0, 253, 110, 0, 10, 0}, {0, 253, 60, 0, 80, 0}, {0, 253, 0, 0, 0, 0}))
+        f.TreeView1.SelectedNode = filho(no(f, pasta), "p.sld")
+        Assert.Equal(linha(0, 10, 10, 110, 10).Concat(linha(0, 110, 10, 60, 80)).Concat(linha(0, 60, 80, 10, 10)), exportar().Skip(4).Take(42))
+    End Sub
+
+    <Fact>
+    Public Sub FimDeCadaSlideDaBiblioteca()
+        ' Headers whose bytes, read as records, lead past the slide's end or into its records.
+        Dim slides()() As Byte = {slide(500, 700, {1, 255}, palavras(0, 0, 499, 699)),
+                                  slide(1000, 700, {1, 255}, palavras(0, 0, 999, 699)),
+                                  slide(100, 100, palavras(10, 10, 90, 90), {5, 251, 5, 252, 251})}
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "lib.slb"), biblioteca({"um", "dois", "tres"}, slides))
+        Dim n As TreeNode = filho(no(f, pasta), "lib.slb")
+        n.Expand()
+        f.TreeView1.SelectedNode = n
+        f.FolderBrowserDialog1.SelectedPath = pasta
+        responder(AddressOf f.ExtrairTodosOsSlidesToolStripMenuItem.PerformClick)
+        Assert.Equal(slides, {"um", "dois", "tres"}.Select(Function(nome) IO.File.ReadAllBytes(IO.Path.Combine(pasta, nome & ".sld"))))
     End Sub
 
 End Class
