@@ -29,6 +29,17 @@ Public Class Form1Tests
         Return no(f, pasta)
     End Function
 
+    ' Exports the slide selected in the tree as DXF and returns its lines.
+    Private Function exportar() As String()
+        Dim destino As String = IO.Path.Combine(pasta, "s.dxf")
+        responder(AddressOf f.ExportarComoDXFToolStripMenuItem.PerformClick, destino)
+        Return IO.File.ReadAllLines(destino)
+    End Function
+
+    Private Function linha(ByVal cor As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As String()
+        Return {"0", "LINE", "8", cor, "62", cor, "10", x1, "20", y1, "11", x2, "21", y2}
+    End Function
+
     <Fact>
     Public Sub Inicia()
         Assert.Equal("SlideViewer2", f.Text)
@@ -139,9 +150,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub ExportaDXF()
         f.TreeView1.SelectedNode = filho(preparar(), "a.sld")
-        Dim destino As String = IO.Path.Combine(pasta, "a.dxf")
-        responder(AddressOf f.ExportarComoDXFToolStripMenuItem.PerformClick, destino)
-        Assert.Equal({"0", "SECTION", "2", "ENTITIES", "0", "LINE", "8", "1", "62", "1", "10", "0", "20", "10", "11", "39", "21", "10", "0", "ENDSEC", "0", "EOF"}, IO.File.ReadAllLines(destino))
+        Assert.Equal({"0", "SECTION", "2", "ENTITIES"}.Concat(linha(1, 0, 10, 39, 10)).Concat({"0", "ENDSEC", "0", "EOF"}), exportar())
     End Sub
 
     <Fact>
@@ -153,8 +162,8 @@ Public Class Form1Tests
     <Fact>
     Public Sub AvisaEscolhaErradaNoMenu()
         Dim n As TreeNode = preparar()
-        Dim avisos = Function(no As TreeNode, item As ToolStripMenuItem)
-                         f.TreeView1.SelectedNode = no
+        Dim avisos = Function(escolhido As TreeNode, item As ToolStripMenuItem)
+                         f.TreeView1.SelectedNode = escolhido
                          Return responder(AddressOf item.PerformClick).Single()
                      End Function
         Assert.Equal(My.Resources.selecionesld, avisos(filho(n, "lib.slb"), f.ExtrairSlideToolStripMenuItem))
@@ -175,17 +184,6 @@ Public Class Form1Tests
         Assert.Equal({My.Resources.slideantigo}, responder(Sub() f.TreeView1.SelectedNode = filho(n, "antigo.sld")))
         Assert.Equal({My.Resources.arqinexist}, responder(Sub() f.TreeView1.SelectedNode = filho(n, "a.sld")))
     End Sub
-
-    ' Exports the slide selected in the tree as DXF and returns its lines.
-    Private Function exportar() As String()
-        Dim destino As String = IO.Path.Combine(pasta, "s.dxf")
-        responder(AddressOf f.ExportarComoDXFToolStripMenuItem.PerformClick, destino)
-        Return IO.File.ReadAllLines(destino)
-    End Function
-
-    Private Function linha(ByVal cor As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As String()
-        Return {"0", "LINE", "8", cor, "62", cor, "10", x1, "20", y1, "11", x2, "21", y2}
-    End Function
 
     <Fact>
     Public Sub DeslocamentosTemSinal()
