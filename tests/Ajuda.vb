@@ -4,9 +4,10 @@
 ''' </summary>
 Friend Module Ajuda
 
+    Private ReadOnly oculto As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+
     Function abrir() As Form1
         Dim app As New My.MyApplication
-        Dim oculto As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         GetType(My.MyApplication).GetMethod("OnCreateMainForm", oculto).Invoke(app, Nothing)
         Dim f As Form1 = GetType(My.MyApplication).GetProperty("MainForm", oculto).GetValue(app)
         f.Show()
@@ -25,7 +26,7 @@ Friend Module Ajuda
                                For Each w As Form In Application.OpenForms
                                    If w.Modal Then
                                        ' Mono's message box keeps its text in this field.
-                                       Dim campo = w.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                       Dim campo = w.GetType().GetField("msgbox_text", oculto)
                                        If campo IsNot Nothing Then lidas.Add(campo.GetValue(w))
                                        If TypeOf w.ActiveControl Is ComboBox Then w.ActiveControl.Text = resposta
                                        Dim botao As IButtonControl = If(w.AcceptButton, TryCast(w.ActiveControl, IButtonControl))
