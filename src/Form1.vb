@@ -160,7 +160,8 @@ tratar:
                         nomeslide = nomeslide & Chr(ByteArray(i))
                     End If
                 Next
-                c = node.Nodes.Add(nomeslide)
+                ' A library read again on the selection of one of its slides keeps the nodes it has.
+                If node.Nodes.Count > n Then c = node.Nodes(n) Else c = node.Nodes.Add(nomeslide)
                 c.ImageIndex = 4
                 ' The number in the tag is the index into inis and fins, read back in
                 ' TreeView1_BeforeSelect1.
@@ -482,13 +483,14 @@ tratar:
         Dim node As TreeNode
         Dim destino As String
         node = TreeView1.SelectedNode
-        ' Only a slide inside a library can be extracted; ini and fim still point at it from its
-        ' selection.
+        ' Only a slide inside a library can be extracted; selecting it again sets ini and fim, which
+        ' expanding another library replaces.
         If node.Tag Like "slb(*)" Then
             SaveFileDialog1.DefaultExt = "sld"
             SaveFileDialog1.FileName = node.Text & ".sld"
             If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 destino = SaveFileDialog1.FileName
+                TreeView1_BeforeSelect1(TreeView1, New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
                 salvarslide(destino, ini, fim)
                 MsgBox(destino & vbCrLf & My.Resources.sldsalvo)
                 desenha()
@@ -539,9 +541,10 @@ tratar:
                 desenha()
             End If
         ElseIf s Like "slb(*)" Then
-            ' The tag "slb(3)" leaves "3", the index filled by lerslb when the library was
-            ' expanded.
+            ' The tag "slb(3)" leaves "3", an index into what lerslb fills on reading the library
+            ' again, since another file or library may have been loaded after its expansion.
             p = s.Replace("slb(", "").Replace(")", "")
+            lerslb(e.Node.Parent)
             ' ini and fim stay set after drawing; the extract and DXF export handlers use them for
             ' the selected slide.
             ini = inis(p)
@@ -557,6 +560,10 @@ tratar:
         origem = TreeView1.SelectedNode
         If origem.Tag = "slb" Then
             If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+                ' Reads the library again, as another file or library may have been loaded since
+                ' its expansion.
+                origem.Nodes.Clear()
+                lerslb(origem)
                 dest = FolderBrowserDialog1.SelectedPath & "\"
                 Dim pastadestino As String = IO.Path.GetFullPath(CStr(dest))
                 If Not pastadestino.EndsWith(IO.Path.DirectorySeparatorChar.ToString()) Then
@@ -634,11 +641,11 @@ tratar:
                         f = New IO.FileInfo(origem)
                         Dim f3 As IO.FileStream = f.OpenRead
                         x = f3.Length
-                        ' Reuses ByteArray as the copy buffer, so the bytes of whatever slide was
-                        ' loaded before are replaced.
-                        ReDim ByteArray(x)
-                        f3.Read(ByteArray, 0, x)
-                        f2.Write(ByteArray, 0, x)
+                        ' Copies through bytes, so the slide in ByteArray stays for the redraw
+                        ' below.
+                        ReDim bytes(x)
+                        f3.Read(bytes, 0, x)
+                        f2.Write(bytes, 0, x)
                         f3.Close()
                     Next
                     f2.Close()
@@ -678,6 +685,8 @@ tratar:
             SaveFileDialog1.FileName = nomeslide & ".dxf"
             If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 destino = SaveFileDialog1.FileName
+                ' Selecting it again reloads the slide, which expanding a library replaces.
+                TreeView1_BeforeSelect1(TreeView1, New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
                 exportadxf(destino, ini, fim)
                 MsgBox(destino & vbCrLf & My.Resources.sldsalvo)
                 desenha()

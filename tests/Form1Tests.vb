@@ -78,7 +78,9 @@ Public Class Form1Tests
     Public Sub DesenhaSlideDaBiblioteca()
         Dim n As TreeNode = filho(preparar(), "lib.slb")
         n.Expand()
-        f.TreeView1.SelectedNode = filho(n, "dois")
+        ' Another file is loaded between the expansion and the slide's selection.
+        f.TreeView1.SelectedNode = filho(n.Parent, "a.sld")
+        responder(Sub() f.TreeView1.SelectedNode = filho(n, "dois"))
         Assert.Equal(New Size(60, 30), f.PictureBox1.Image.Size)
         Assert.Equal(Color.FromArgb(0, 0, 255), cor(30, 10))
     End Sub
@@ -108,9 +110,12 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ExtraiSlide()
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "outra.slb"), biblioteca({"x"}, vermelha))
         Dim n As TreeNode = filho(preparar(), "lib.slb")
         n.Expand()
         f.TreeView1.SelectedNode = filho(n, "dois")
+        ' Another library is expanded while the slide stays selected.
+        filho(n.Parent, "outra.slb").Expand()
         Dim destino As String = IO.Path.Combine(pasta, "extraido.sld")
         Dim msgs = responder(AddressOf f.ExtrairSlideToolStripMenuItem.PerformClick, destino)
         Assert.Equal(azul, IO.File.ReadAllBytes(destino))
@@ -121,6 +126,7 @@ Public Class Form1Tests
     Public Sub ExtraiTodosOsSlides()
         Dim n As TreeNode = filho(preparar(), "lib.slb")
         n.Expand()
+        f.TreeView1.SelectedNode = filho(n.Parent, "a.sld")
         f.TreeView1.SelectedNode = n
         f.FolderBrowserDialog1.SelectedPath = IO.Path.Combine(pasta, "sub")
         Dim msgs = responder(AddressOf f.ExtrairTodosOsSlidesToolStripMenuItem.PerformClick)
@@ -134,6 +140,10 @@ Public Class Form1Tests
     Public Sub CriaBibliotecaDaPasta()
         Dim n As TreeNode = preparar()
         IO.File.WriteAllBytes(IO.Path.Combine(pasta, "b.sld"), azul)
+        ' A slide of the library is on view; it is drawn again after the copy.
+        Dim antes As TreeNode = filho(n, "lib.slb")
+        antes.Expand()
+        f.TreeView1.SelectedNode = filho(antes, "um")
         f.TreeView1.SelectedNode = n
         Dim msgs = responder(AddressOf f.CriarSLBDestaPastaToolStripMenuItem.PerformClick, IO.Path.Combine(pasta, "nova.slb"))
         Assert.Equal({My.Resources.criaslb}, msgs)
@@ -149,7 +159,9 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ExportaDXF()
-        f.TreeView1.SelectedNode = filho(preparar(), "a.sld")
+        Dim n As TreeNode = preparar()
+        f.TreeView1.SelectedNode = filho(n, "a.sld")
+        filho(n, "lib.slb").Expand()
         Assert.Equal({"0", "SECTION", "2", "ENTITIES"}.Concat(linha(1, 0, 10, 39, 10)).Concat({"0", "ENDSEC", "0", "EOF"}), exportar())
     End Sub
 
