@@ -363,7 +363,7 @@ tratar:
             If ByteArray(ini + 18) = 1 Then
                 MsgBox(My.Resources.slideantigo)
             Else
-                Dim pic As New Bitmap(PictureBox1.Width, PictureBox1.Height)
+                Dim pic As New Bitmap(PictureBox1.Width, PictureBox1.Height), anterior As Image
                 Dim g As System.Drawing.Graphics = Graphics.FromImage(pic)
                 Dim p As Pen = New Pen(Color.Blue, 1)
                 Dim pa As SolidBrush = New SolidBrush(Color.AliceBlue)
@@ -433,7 +433,12 @@ tratar:
                     ToolStripProgressBar1.Increment(na)
                 End While
                 ToolStripProgressBar1.Value = fim
+                g.Dispose()
+                p.Dispose()
+                pa.Dispose()
+                anterior = PictureBox1.Image
                 PictureBox1.Image = pic
+                If anterior IsNot Nothing Then anterior.Dispose()
             End If
         End If
 sair:
@@ -449,18 +454,20 @@ tratar:
         Dim f As New IO.FileInfo(arq)
         Dim f2 As IO.FileStream
         f2 = f.Create
-        Dim i As Object
-        Dim tam As Object, dados() As Byte, n As Byte
-        ' Copies bytes ini through fim + 1, e.g. ini 528 and fim 1000 write 474 bytes.
-        tam = fim - ini + 1
-        ReDim dados(tam)
-        For i = ini To fim + 1
-            n = 0
-            n = ByteArray(i)
-            dados(i - ini) = n
-        Next
-        f2.Write(dados, 0, tam + 1)
-        f2.Close()
+        Using f2
+            Dim i As Object
+            Dim tam As Object, dados() As Byte, n As Byte
+            ' Copies bytes ini through fim + 1, e.g. ini 528 and fim 1000 write 474 bytes.
+            tam = fim - ini + 1
+            ReDim dados(tam)
+            For i = ini To fim + 1
+                n = 0
+                n = ByteArray(i)
+                dados(i - ini) = n
+            Next
+            f2.Write(dados, 0, tam + 1)
+            f2.Close()
+        End Using
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
