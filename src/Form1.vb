@@ -623,9 +623,9 @@ tratar:
                         ' stored in the entry.
                         p = origem.Substring(x + 1, origem.Length - 5 - x)
                         ' A fresh zeroed buffer each pass, so names shorter than 32 characters are
-                        ' padded with zero bytes.
+                        ' padded with zero bytes; longer names are cut to the entry's 32.
                         ReDim bytes(36)
-                        For im = 0 To p.Length - 1
+                        For im = 0 To Math.Min(p.Length, 32) - 1
                             bytes(im) = Asc(p.Chars(im))
                         Next
                         n = inicio

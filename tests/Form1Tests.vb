@@ -139,7 +139,9 @@ Public Class Form1Tests
     <Fact>
     Public Sub CriaBibliotecaDaPasta()
         Dim n As TreeNode = preparar()
-        IO.File.WriteAllBytes(IO.Path.Combine(pasta, "b.sld"), azul)
+        ' A name longer than a library entry holds.
+        Dim longo As String = New String("b"c, 40)
+        IO.File.WriteAllBytes(IO.Path.Combine(pasta, longo & ".sld"), azul)
         ' A slide of the library is on view; it is drawn again after the copy.
         Dim antes As TreeNode = filho(n, "lib.slb")
         antes.Expand()
@@ -151,8 +153,8 @@ Public Class Form1Tests
         Assert.Equal(CByte(65), IO.File.ReadAllBytes(IO.Path.Combine(pasta, "nova.slb"))(0))
         Dim nova As TreeNode = filho(n, "nova.slb")
         nova.Expand()
-        Assert.Equal({"a", "b"}, textos(nova).OrderBy(Function(t) t))
-        f.TreeView1.SelectedNode = filho(nova, "b")
+        Assert.Equal({"a", longo.Substring(0, 32)}, textos(nova).OrderBy(Function(t) t))
+        f.TreeView1.SelectedNode = filho(nova, longo.Substring(0, 32))
         Assert.Equal(New Size(60, 30), f.PictureBox1.Image.Size)
         Assert.Equal(Color.FromArgb(0, 0, 255), cor(30, 10))
     End Sub
