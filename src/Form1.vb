@@ -48,7 +48,7 @@ Public Class Form1
             ns = TreeView1.Nodes.Add(driv)
             ns.ImageIndex = 2
             ns.Tag = "dri"
-            ' The empty child only makes the expand sign show; TreeView1_BeforeExpand1 replaces it
+            ' The empty child only makes the expand sign show; TreeView1_BeforeExpand replaces it
             ' with the real contents.
             ns.Nodes.Add("")
         Next
@@ -164,7 +164,7 @@ tratar:
                 If node.Nodes.Count > n Then c = node.Nodes(n) Else c = node.Nodes.Add(nomeslide)
                 c.ImageIndex = 4
                 ' The number in the tag is the index into inis and fins, read back in
-                ' TreeView1_BeforeSelect1.
+                ' TreeView1_BeforeSelect.
                 c.Tag = "slb(" & n & ")"
                 p = p + 36
                 n = n + 1
@@ -497,7 +497,7 @@ tratar:
             SaveFileDialog1.FileName = node.Text & ".sld"
             If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 destino = SaveFileDialog1.FileName
-                TreeView1_BeforeSelect1(TreeView1, New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
+                TreeView1_BeforeSelect(TreeView1, New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
                 salvarslide(destino, ini, fim)
                 MsgBox(destino & vbCrLf & My.Resources.sldsalvo)
                 desenha()
@@ -527,7 +527,7 @@ tratar:
     End Sub
 
 
-    Private Sub TreeView1_BeforeExpand1(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeExpand
+    Private Sub TreeView1_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeExpand
         ' Removes the empty placeholder child that made the node expandable, and any children from
         ' an earlier expansion.
         e.Node.Nodes.Clear()
@@ -539,7 +539,7 @@ tratar:
         PegaNofilhos(e.Node)
     End Sub
 
-    Private Sub TreeView1_BeforeSelect1(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeSelect
+    Private Sub TreeView1_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeSelect
         Dim p As Long, s As String
         arquivo.Text = e.Node.FullPath()
         s = e.Node.Tag
@@ -693,7 +693,7 @@ tratar:
             If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 destino = SaveFileDialog1.FileName
                 ' Selecting it again reloads the slide, which expanding a library replaces.
-                TreeView1_BeforeSelect1(TreeView1, New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
+                TreeView1_BeforeSelect(TreeView1, New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
                 exportadxf(destino, ini, fim)
                 MsgBox(destino & vbCrLf & My.Resources.sldsalvo)
                 desenha()
