@@ -699,7 +699,7 @@ tratar:
                 desenha()
             End If
         Else
-            MsgBox(My.Resources.slecionesldslb)
+            MsgBox(My.Resources.selecionesldslb)
             Exit Sub
         End If
     End Sub

@@ -185,7 +185,7 @@ Public Class Form1Tests
         Assert.Equal(My.Resources.selecioneslb, avisos(filho(n, "a.sld"), f.ExtrairTodosOsSlidesToolStripMenuItem))
         Assert.Equal(My.Resources.selecionepasta, avisos(filho(n, "a.sld"), f.CriarSLBDestaPastaToolStripMenuItem))
         Assert.Equal(My.Resources.criaslbcontenha & vbCrLf & My.Resources.criaslbcontenhafim, avisos(filho(n, "sub"), f.CriarSLBDestaPastaToolStripMenuItem))
-        Assert.Equal(My.Resources.slecionesldslb, avisos(n, f.ExportarComoDXFToolStripMenuItem))
+        Assert.Equal(My.Resources.selecionesldslb, avisos(n, f.ExportarComoDXFToolStripMenuItem))
     End Sub
 
     <Fact>

@@ -165,9 +165,9 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized string similar to SLIDEDECK SELECIONADOS{}LISTAS DE BULLET POINTS SELECIONADAS.
         '''</summary>
-        Friend ReadOnly Property slecionesldslb() As String
+        Friend ReadOnly Property selecionesldslb() As String
             Get
-                Return ResourceManager.GetString("slecionesldslb", resourceCulture)
+                Return ResourceManager.GetString("selecionesldslb", resourceCulture)
             End Get
         End Property
 
