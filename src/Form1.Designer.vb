@@ -40,7 +40,7 @@ Partial Class Form1
         Me.redesenha = New System.Windows.Forms.Button()
         Me.zmais = New System.Windows.Forms.Button()
         Me.zmenos = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.corfundo = New System.Windows.Forms.Button()
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
         Me.TreeView1 = New System.Windows.Forms.TreeView()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
@@ -171,7 +171,7 @@ Partial Class Form1
         Me.SplitContainer1.Panel1.Controls.Add(Me.redesenha)
         Me.SplitContainer1.Panel1.Controls.Add(Me.zmais)
         Me.SplitContainer1.Panel1.Controls.Add(Me.zmenos)
-        Me.SplitContainer1.Panel1.Controls.Add(Me.Button1)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.corfundo)
         Me.SplitContainer1.Panel1MinSize = 26
         '
         'SplitContainer1.Panel2
@@ -212,15 +212,15 @@ Partial Class Form1
         Me.zmenos.TabIndex = 1
         Me.zmenos.UseVisualStyleBackColor = True
         '
-        'Button1
+        'corfundo
         '
-        Me.Button1.BackColor = System.Drawing.Color.Black
-        Me.Button1.Dock = System.Windows.Forms.DockStyle.Right
-        Me.Button1.Location = New System.Drawing.Point(583, 0)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(26, 26)
-        Me.Button1.TabIndex = 0
-        Me.Button1.UseVisualStyleBackColor = False
+        Me.corfundo.BackColor = System.Drawing.Color.Black
+        Me.corfundo.Dock = System.Windows.Forms.DockStyle.Right
+        Me.corfundo.Location = New System.Drawing.Point(583, 0)
+        Me.corfundo.Name = "corfundo"
+        Me.corfundo.Size = New System.Drawing.Size(26, 26)
+        Me.corfundo.TabIndex = 0
+        Me.corfundo.UseVisualStyleBackColor = False
         '
         'SplitContainer2
         '
@@ -310,7 +310,7 @@ Partial Class Form1
     Friend WithEvents ExportarComoDXFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents SairToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents corfundo As System.Windows.Forms.Button
     Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog

@@ -470,12 +470,12 @@ tratar:
         End Using
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub corfundo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles corfundo.Click
         Dim x
         x = ColorDialog1.ShowDialog()
         ' A result of 1 is DialogResult.OK; cancelling keeps the current background.
         If x = 1 Then
-            Button1.BackColor = ColorDialog1.Color
+            corfundo.BackColor = ColorDialog1.Color
             PictureBox1.BackColor = ColorDialog1.Color
             desenha()
         End If

@@ -103,8 +103,8 @@ Public Class Form1Tests
     Public Sub EscolheCorDeFundo()
         f.TreeView1.SelectedNode = filho(preparar(), "a.sld")
         f.ColorDialog1.Color = Color.Yellow
-        responder(AddressOf f.Button1.PerformClick)
-        Assert.Equal(Color.Yellow.ToArgb(), f.Button1.BackColor.ToArgb())
+        responder(AddressOf f.corfundo.PerformClick)
+        Assert.Equal(Color.Yellow.ToArgb(), f.corfundo.BackColor.ToArgb())
         Assert.Equal(Color.Yellow.ToArgb(), f.PictureBox1.BackColor.ToArgb())
     End Sub
 
