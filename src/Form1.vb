@@ -471,10 +471,8 @@ tratar:
     End Sub
 
     Private Sub corfundo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles corfundo.Click
-        Dim x
-        x = ColorDialog1.ShowDialog()
-        ' A result of 1 is DialogResult.OK; cancelling keeps the current background.
-        If x = 1 Then
+        ' Cancelling keeps the current background.
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             corfundo.BackColor = ColorDialog1.Color
             PictureBox1.BackColor = ColorDialog1.Color
             desenha()
