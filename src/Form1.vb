@@ -145,7 +145,7 @@ tratar:
             Dim i As Object
             Dim na As Object
             Dim x As Object
-            Dim n1, n2
+            Dim n2
             ' A library has no drawable slide of its own; fim = 0 makes desenha and exportadxf do
             ' nothing until one of its slides is selected.
             fim = 0
@@ -187,7 +187,6 @@ tratar:
             For p = 0 To n
                 i = inis(p) + 31
                 While i < nBytesRead
-                    n1 = ByteArray(i)
                     n2 = ByteArray(i + 1)
                     ' The second byte of each record selects its kind and length: 252 ends the
                     ' slide, 0-127 is an 8-byte vector, 251 a 5-byte offset vector, 253 a fill of
@@ -456,14 +455,12 @@ tratar:
         f2 = f.Create
         Using f2
             Dim i As Object
-            Dim tam As Object, dados() As Byte, n As Byte
+            Dim tam As Object, dados() As Byte
             ' Copies bytes ini through fim + 1, e.g. ini 528 and fim 1000 write 474 bytes.
             tam = fim - ini + 1
             ReDim dados(tam)
             For i = ini To fim + 1
-                n = 0
-                n = ByteArray(i)
-                dados(i - ini) = n
+                dados(i - ini) = ByteArray(i)
             Next
             f2.Write(dados, 0, tam + 1)
             f2.Close()
@@ -570,7 +567,7 @@ tratar:
                 origem.Nodes.Clear()
                 lerslb(origem)
                 dest = FolderBrowserDialog1.SelectedPath & "\"
-                Dim pastadestino As String = IO.Path.GetFullPath(CStr(dest))
+                Dim pastadestino As String = IO.Path.GetFullPath(dest)
                 If Not pastadestino.EndsWith(IO.Path.DirectorySeparatorChar.ToString()) Then
                     pastadestino = pastadestino & IO.Path.DirectorySeparatorChar
                 End If
@@ -601,7 +598,7 @@ tratar:
         Dim cabecalho() As Byte = {65, 117, 116, 111, 67, 65, 68, 32, 83, 108, 105, 100, 101, 32, 76, 105, 98, 114, 97, 114, 121, 32, 49, 46, 48, 13, 10, 26, 0, 0, 0, 0}
         Dim f As IO.FileInfo, f2 As IO.FileStream, bytes() As Byte, inicio As Object
         Dim x As Object, p As String, im As Object, t As Byte, n As Long
-        Dim dirslds() As Object, i As Long
+        Dim dirslds() As Object
         node = TreeView1.SelectedNode
         If node.Tag = "dir" Then
             dirslds = IO.Directory.GetFiles(caminho(node), "*.sld")
@@ -630,7 +627,7 @@ tratar:
                         For im = 0 To 3
                             ' Writes the offset least significant byte first, e.g. 176 gives B0 00
                             ' 00 00.
-                            t = n - (256 * Math.DivRem(n, 256, i))
+                            t = n Mod 256
                             bytes(32 + im) = t
                             n = (n - t) / 256
                         Next
